@@ -793,6 +793,106 @@ Partial Public Class Gauge
         Label.Update()
     End Sub
 
+    Public Sub New()
+        ' Base figures for the 150 x 150 control; recalc_values scales them by kZoom. They and
+        ' the scale range come first: under Mono the designer's font scaling already resizes the
+        ' control inside InitializeComponent, and Gauge_Resize needs them.
+        _constSize = 150
+        _constBkGdWidth = 150
+        _constBkGdHeight = 150
+        _constBkGdBorderWidth = 20
+        _constScaleRadius = 48
+        _constScaleRadius2 = 53
+        _constScaleRadiusText = 55
+        _constKnobRadius = 45
+        _constCapRadius = 28
+        _constMarkerWidth = 8
+        _constMarkerHeight = 8
+        _constMarkerPosition = 36
+        _constLocationLabel = New Point(62, 127)
+        _constSizeLabel = New Size(26, 15)
+        _constLabelSizeFont = 9
+        ScaleMax = 100
+        InitializeComponent()
+
+        ' Mono ignores Knob.Region, so the box's corners show the scale through a transparent back.
+        Knob.BackColor = Color.Transparent
+        _PasswordSizeFont = 14
+        MyPassword = "<LICENSE_PASSWORD>"
+
+        ' Bright comes before the colours, which take it as their alpha, and the scale range
+        ' before everything that divides by it.
+        Bright = 255
+        CountStepLight = 10
+        IntervalLight = 10
+        BkGdGrCol1 = Color.DimGray
+        BkGdGrCol2 = Color.WhiteSmoke
+        LightColor1 = Color.Aqua
+        LightColor2 = Color.Blue
+        Light = True
+        BkGdStyle = myBkGdStyle.Style1
+        ScaleMin = 0
+        ScaleInterval = 10
+        StepValue = 5
+        AngleRotateStart = 30
+        ScaleStyle = myScaleStyle.Style1
+        ScaleColor = Color.Black
+        ScaleLineWidth = 1
+        ScaleArcWidth = 1
+        ScaleNumberVisible = True
+        ScaleNumberColor = Color.Black
+        ScaleSizeFont = 6
+        ScaleLightColor = Color.Red
+        ScaleLight = True
+        GradientColor1 = Color.DimGray
+        GradientColor2 = Color.Gainsboro
+        KnobDrawContur = True
+        KnobDrawColor = Color.Black
+        CapGradientStyle = myInnerGradientStyle.Vertical
+        CapReflection = myCapReflection.Blik
+        MarkerColor1 = Color.Black
+        MarkerColor2 = Color.DimGray
+        MarkerLightColor1 = Color.OrangeRed
+        MarkerLightColor2 = Color.Yellow
+        MarkerLight = True
+        VisibleLabel = True
+        FontLabel = Label.Font
+        ForeColorLabel = Color.Black
+        BackColorLabel = Color.Transparent
+        CompositingQuality = CompositingQuality.HighQuality
+        SmoothingMode = SmoothingMode.HighQuality
+        GammaCorrection = True
+        recalc_values()
+    End Sub
+
+    ''' <summary>
+    ''' Scales every size from its base figure by kZoom = Width / 150, so a 300 wide control
+    ''' gets a knob radius of 90. The knob stays centred.
+    ''' </summary>
+    Private Sub recalc_values()
+        kZoom = Me.Width / _constSize
+        _BkGdWidth = _constBkGdWidth * kZoom
+        _BkGdHeight = _constBkGdHeight * kZoom
+        _BkGdBorderWidth = _constBkGdBorderWidth * kZoom
+        _ScaleRadius = _constScaleRadius * kZoom
+        _ScaleRadius2 = _constScaleRadius2 * kZoom
+        _ScaleRadiusText = _constScaleRadiusText * kZoom
+        _KnobRadius = _constKnobRadius * kZoom
+        _CapRadius = _constCapRadius * kZoom
+        _MarkerWidth = _constMarkerWidth * kZoom
+        _MarkerHeight = _constMarkerHeight * kZoom
+        _MarkerPosition = _constMarkerPosition * kZoom
+        Knob.Bounds = New Rectangle(Me.Width / 2 - _KnobRadius, Me.Height / 2 - _KnobRadius, _KnobRadius * 2, _KnobRadius * 2)
+        _LocationLabel = New Point(_constLocationLabel.X * kZoom, _constLocationLabel.Y * kZoom)
+        _SizeLabel = New Size(_constSizeLabel.Width * kZoom, _constSizeLabel.Height * kZoom)
+        Label.Bounds = New Rectangle(_LocationLabel, _SizeLabel)
+        Label.Font = New Font(Label.Font.FontFamily, CSng(_constLabelSizeFont * kZoom), Label.Font.Style)
+        ' Gauge_Resize compares the next size with these to tell which side the user changed.
+        WF = Me.Width
+        HF = Me.Height
+        Refresh()
+    End Sub
+
     Private Sub Quality_paint(ByVal g As Graphics)
         g.CompositingQuality = _CompositingQuality
         g.SmoothingMode = _SmoothingMode
@@ -1101,6 +1201,101 @@ Partial Public Class Gauge
         End If
 
     End Sub
+
+    ''' <summary>
+    ''' Paints the knob box: the body, the cap with its reflection, and the marker at angleRotate.
+    ''' </summary>
+    Private Sub create_Knob(ByVal g As Graphics)
+        Quality_paint(g)
+        Dim xc As Single = Knob.Width / 2, yc As Single = Knob.Height / 2
+        ' One pixel inside the circle, as for the Slider's regulator, so the corners of the box
+        ' show what lies underneath.
+        Dim clipPath As New GraphicsPath
+        clipPath.AddEllipse(0, 0, Knob.Width - 1, Knob.Height - 1)
+        Knob.Region = New Region(clipPath)
+
+        If _KnobVisibleStyle <> myKnobVisibleStyle.Cap Then
+            Dim knobPath As New GraphicsPath
+            If _KnobStyle = myKnobStyle.Style1 Then
+                ' A ribbed rim: 48 corners alternating between the full radius and 0.9 of it.
+                Dim p(47) As PointF
+                For i As Integer = 0 To 47
+                    Dim r As Single = (xc - 1) * If(i Mod 2 = 0, 1, 0.9)
+                    p(i) = New PointF(xc + r * Math.Cos(i * Math.PI / 24), yc + r * Math.Sin(i * Math.PI / 24))
+                Next
+                knobPath.AddPolygon(p)
+            Else
+                knobPath.AddEllipse(0, 0, Knob.Width - 1, Knob.Height - 1)
+            End If
+            g.FillPath(create_brush(knobPath, _KnobGradientStyle, _GradientColor1, _GradientColor2), knobPath)
+            If _KnobDrawContur Then g.DrawPath(New Pen(_KnobDrawColor), knobPath)
+        End If
+
+        If _KnobVisibleStyle <> myKnobVisibleStyle.Knob Then
+            Dim capPath As New GraphicsPath
+            capPath.AddEllipse(xc - _CapRadius, yc - _CapRadius, _CapRadius * 2.0F, _CapRadius * 2.0F)
+            ' The knob's colours in reverse order, so the cap stands out from the body.
+            g.FillPath(create_brush(capPath, _CapGradientStyle, _GradientColor2, _GradientColor1), capPath)
+            Dim reflection As New SolidBrush(Color.FromArgb(150, Color.White))
+            Select Case _CapReflection
+                Case myCapReflection.Circle
+                    ' A round highlight in the upper left of the cap.
+                    g.FillEllipse(reflection, xc - _CapRadius * 0.6F, yc - _CapRadius * 0.6F, _CapRadius * 0.5F, _CapRadius * 0.5F)
+                Case myCapReflection.Blik
+                    ' A glare along the upper left rim of the cap.
+                    g.DrawArc(New Pen(reflection, _CapRadius * 0.15F), xc - _CapRadius * 0.8F, yc - _CapRadius * 0.8F, _CapRadius * 1.6F, _CapRadius * 1.6F, 190, 70)
+            End Select
+        End If
+
+        ' The marker is built straight below the centre, at angle 0, and then turned by
+        ' angleRotate about the centre; GDI+ turns clockwise, as angleRotate counts.
+        Dim markerPath As New GraphicsPath
+        Dim ym As Single = yc + _MarkerPosition
+        Dim w As Single = _MarkerWidth, h As Single = _MarkerHeight
+        Select Case _MarkerStyle
+            Case myMarkerStyle.Circle
+                markerPath.AddEllipse(xc - w / 2, ym - h / 2, w, h)
+            Case myMarkerStyle.Diamond
+                markerPath.AddPolygon(New PointF() {New PointF(xc, ym - h / 2), New PointF(xc + w / 2, ym), New PointF(xc, ym + h / 2), New PointF(xc - w / 2, ym)})
+            Case myMarkerStyle.Style1
+                ' A bar along the radius, half as wide and twice as long as the marker size.
+                markerPath.AddRectangle(New RectangleF(xc - w / 4, ym - h, w / 2, h * 2))
+        End Select
+        Dim myMatrix As New Matrix
+        myMatrix.RotateAt(angleRotate, New PointF(xc, yc))
+        markerPath.Transform(myMatrix)
+        If _MarkerLight And (bMoveMouse Or KnobMouseDown) Then
+            g.FillPath(create_brush(markerPath, _MarkerGradientStyle, _MarkerLightColor1, _MarkerLightColor2), markerPath)
+        Else
+            g.FillPath(create_brush(markerPath, _MarkerGradientStyle, _MarkerColor1, _MarkerColor2), markerPath)
+        End If
+    End Sub
+
+    ''' <summary>
+    ''' The brush for a knob part. Center puts color2 in the middle and color1, with the Bright
+    ''' alpha, at the edge, as on the Slider; GradationsGray ignores both colours.
+    ''' </summary>
+    Private Function create_brush(ByVal path As GraphicsPath, ByVal style As myGradientStyle, ByVal color1 As Color, ByVal color2 As Color) As Brush
+        Dim rect As RectangleF = path.GetBounds
+        Select Case style
+            Case myGradientStyle.Center
+                Dim b As New PathGradientBrush(path)
+                b.CenterColor = color2
+                b.SurroundColors = New Color() {Color.FromArgb(_Bright, color1.R, color1.G, color1.B)}
+                Return b
+            Case myGradientStyle.GradationsGray
+                Dim b As New LinearGradientBrush(rect, Color.Gray, Color.Gray, LinearGradientMode.ForwardDiagonal)
+                Dim blend As New ColorBlend
+                blend.Colors = New Color() {Color.DimGray, Color.Gainsboro, Color.Gray, Color.WhiteSmoke, Color.DimGray}
+                blend.Positions = New Single() {0, 0.25, 0.5, 0.75, 1}
+                b.InterpolationColors = blend
+                Return b
+            Case Else
+                Dim b As New LinearGradientBrush(rect, color1, color2, If(style = myGradientStyle.Horizontal, LinearGradientMode.Horizontal, LinearGradientMode.Vertical))
+                b.GammaCorrection = _GammaCorrection
+                Return b
+        End Select
+    End Function
     ''' <summary>
     ''' True while the pointer is over the knob after a move; it gates the wheel handler.
     ''' </summary>
