@@ -1403,7 +1403,7 @@ Partial Public Class Gauge
                         Value = Me._ScaleMax - Value
                     End If
                 Else
-                    If Me.angleRotate > 360 - Me._AngleRotateStart And Value <> _ScaleMax Then
+                    If Me.angleRotate >= 360 - Me._AngleRotateStart And Value <> _ScaleMax Then
                         Me.angleRotate = 360 - Me._AngleRotateStart
                         Knob.Invalidate()
                         Knob.Update()
@@ -1414,7 +1414,7 @@ Partial Public Class Gauge
                         End If
 
                     End If
-                    If Me.angleRotate < Me._AngleRotateStart And Value <> _ScaleMin Then
+                    If Me.angleRotate <= Me._AngleRotateStart And Value <> _ScaleMin Then
                         Me.angleRotate = Me._AngleRotateStart
                         Knob.Invalidate()
                         Knob.Update()
@@ -1430,7 +1430,7 @@ Partial Public Class Gauge
         End If
         Label.Text = _Value.ToString
         Label.Update()
-
+        angleRotateLast = angleRotate
     End Sub
 
     Private Sub edit_angleRotate()
