@@ -23,6 +23,7 @@ Partial Class Slider
         Me.PictureBox1 = New System.Windows.Forms.PictureBox
         Me.Regulator = New System.Windows.Forms.PictureBox
         Me.TimerLight = New System.Windows.Forms.Timer(Me.components)
+        Me.TimerSlider = New System.Windows.Forms.Timer(Me.components)
         Me.ctrlToolTip = New System.Windows.Forms.ToolTip(Me.components)
         CType(Me.PictureBox1, System.ComponentModel.ISupportInitialize).BeginInit()
         CType(Me.Regulator, System.ComponentModel.ISupportInitialize).BeginInit()
@@ -51,6 +52,10 @@ Partial Class Slider
         '
         Me.TimerLight.Interval = 10
         '
+        'TimerSlider
+        '
+        Me.TimerSlider.Interval = 50
+        '
         'ctrlToolTip
         '
         Me.ctrlToolTip.AutomaticDelay = 200
@@ -74,6 +79,7 @@ Partial Class Slider
     Friend WithEvents PictureBox1 As System.Windows.Forms.PictureBox
     Friend WithEvents Regulator As System.Windows.Forms.PictureBox
     Friend WithEvents TimerLight As System.Windows.Forms.Timer
+    Friend WithEvents TimerSlider As System.Windows.Forms.Timer
     Friend WithEvents ctrlToolTip As System.Windows.Forms.ToolTip
 
 End Class

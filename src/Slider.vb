@@ -1095,7 +1095,8 @@ Public Class Slider
                         ' Distance split into count equal moves. Example: from y 65 to y 25 with
                         ' count 2 gives 20 pixels per move.
                         interval = Math.Abs(Regulator.Location.Y - PictureBox1ClickMousePosY) / count
-                        TimerLight.Enabled = True
+                        countMoving = 0
+                        TimerSlider.Enabled = True
                 End Select
             Case Is = TypActionClick.AddStep
                 ' Compares the click with the knob's top edge. A click below adds a step, which
@@ -1110,6 +1111,21 @@ Public Class Slider
         End Select
     End Sub
 
+#Region "Таймер перемещения бегунка"
+
+    Private Sub TimerSlider_Tick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles TimerSlider.Tick
+        ' Moves the knob interval pixels towards the clicked point on each tick. The last of the
+        ' count moves lands exactly on it, and the value is then taken from there, as a drag does.
+        countMoving += 1
+        If countMoving < count Then
+            Regulator.Location = New Point(Regulator.Location.X, Regulator.Location.Y + Math.Sign(PictureBox1ClickMousePosY - Regulator.Location.Y) * interval)
+        Else
+            TimerSlider.Enabled = False
+            Regulator.Location = New Point(Regulator.Location.X, PictureBox1ClickMousePosY)
+            Call edit_value(PictureBox1ClickMousePosY)
+        End If
+    End Sub
+#End Region
 #Region "Таймер подсветки фона"
 
     Private Sub TimerLight_Tick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles TimerLight.Tick
@@ -1194,6 +1210,7 @@ Public Class Slider
     Private PictureBox1ClickMousePosY As Integer
     Private count As Integer = 2 ' количество движений для автоматического бегунка
     Private interval As Integer
+    Private countMoving As Integer ' сделанные движения автоматического бегунка
 
     Private Sub Quality_paint(ByVal g As System.Drawing.Graphics)
         g.CompositingQuality = _CompositingQuality
