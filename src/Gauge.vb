@@ -815,7 +815,8 @@ Partial Public Class Gauge
         ScaleMax = 100
         InitializeComponent()
 
-        ' Mono ignores Knob.Region, so the box's corners show the scale through a transparent back.
+        ' Under Mono the box still covers its corners outside Knob.Region; a transparent back
+        ' shows the scale there.
         Knob.BackColor = Color.Transparent
         _PasswordSizeFont = 14
         MyPassword = "<LICENSE_PASSWORD>"
@@ -887,9 +888,8 @@ Partial Public Class Gauge
         _SizeLabel = New Size(_constSizeLabel.Width * kZoom, _constSizeLabel.Height * kZoom)
         Label.Bounds = New Rectangle(_LocationLabel, _SizeLabel)
         Label.Font = New Font(Label.Font.FontFamily, CSng(_constLabelSizeFont * kZoom), Label.Font.Style)
-        ' Gauge_Resize compares the next size with these to tell which side the user changed.
+        ' Gauge_Resize compares the next width with this to tell which side the user changed.
         WF = Me.Width
-        HF = Me.Height
         Refresh()
     End Sub
 
