@@ -17,7 +17,7 @@ Public Class SliderTests
     End Sub
 
     <Fact>
-    Sub PaintsTheTrackAndTheRegulatorAtTheValuesPlace()
+    Sub PaintsTheTrackAndTheRegulator()
         Dim slider As New Slider With {.LineColor = Color.Lime, .RegGradientColor1 = Color.Blue, .RegGradientColor2 = Color.Blue}
         Dim track = Part(slider, "PictureBox1"), regulator = Part(slider, "Regulator")
         Assert.Equal(Color.Lime.ToArgb, Painted(track).GetPixel(track.Width \ 2, slider.LineOtstup + 5).ToArgb)
