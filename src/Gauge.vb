@@ -111,9 +111,11 @@ Partial Public Class Gauge
             _Bright = value
             ' Bright is the alpha of both background colours. _Bright is a Byte, so a value
             ' outside 0..255 throws OverflowException on the assignment above. The light colours
-            ' keep the alpha they got when last set.
+            ' keep the alpha they got when last set; the ring is painted from the current colours.
             _BkGdGrCol1 = Color.FromArgb(_Bright, _BkGdGrCol1.R, _BkGdGrCol1.G, _BkGdGrCol1.B)
             _BkGdGrCol2 = Color.FromArgb(_Bright, _BkGdGrCol2.R, _BkGdGrCol2.G, _BkGdGrCol2.B)
+            _LightColCurrentr1 = _BkGdGrCol1
+            _LightColCurrentr2 = _BkGdGrCol2
             Refresh()
         End Set
     End Property
@@ -354,6 +356,8 @@ Partial Public Class Gauge
         End Get
         Set(ByVal value As Boolean)
             _ScaleReverse = value
+            edit_angleRotate()
+            angleRotateLast = angleRotate
             Refresh()
         End Set
     End Property
@@ -974,7 +978,7 @@ Partial Public Class Gauge
                 ' A band about 5 pixels wide just outside the inner edge of the first ring.
                 p3.AddEllipse(New RectangleF(CSng(Me.Width / 2 - _BkGdWidth / 2 + _BkGdBorderWidth / 2 - 5), CSng(Me.Height / 2 - _BkGdHeight / 2 + _BkGdBorderWidth / 2 - 5), CSng(_BkGdWidth - _BkGdBorderWidth + 10), CSng(_BkGdHeight - _BkGdBorderWidth + 10)))
                 p3.AddEllipse(New RectangleF(CSng(Me.Width / 2 - _BkGdWidth / 2 + _BkGdBorderWidth / 2), CSng(Me.Height / 2 - _BkGdHeight / 2 + _BkGdBorderWidth / 2), CSng(_BkGdWidth - _BkGdBorderWidth), CSng(_BkGdHeight - _BkGdBorderWidth)))
-                Dim point31 As New Point(p3.GetBounds.X, p3.GetBounds.Y), point32 As New Point(p3.GetBounds.X + p3.GetBounds.Width, p3.GetBounds.Y + p2.GetBounds.Height)
+                Dim point31 As New Point(p3.GetBounds.X, p3.GetBounds.Y), point32 As New Point(p3.GetBounds.X + p3.GetBounds.Width, p3.GetBounds.Y + p3.GetBounds.Height)
 
                 Dim l3 As New LinearGradientBrush(point31, point32, _LightColCurrentr1, _LightColCurrentr2) 'Light color
                 l3.GammaCorrection = _GammaCorrection
@@ -1366,6 +1370,8 @@ Partial Public Class Gauge
     Private Sub rotate(ByVal x As Integer, ByVal y As Integer, ByVal click As Boolean)
         Dim x0 = Knob.Width / 2
         Dim y0 = Knob.Height / 2
+        ' The pointer exactly on the centre gives no angle, so the knob stays where it is.
+        If x = x0 And y = y0 Then Exit Sub
         ' The reference point is the bottom middle of the knob, so the angle is measured from
         ' straight down.
         angleRotate = angleGR(x0, y0, x0, Knob.Height, x, y)
@@ -1398,12 +1404,13 @@ Partial Public Class Gauge
                     Value = Math.Round((angleRotate - Me._AngleRotateStart) * Math.Abs(_ScaleMax - _ScaleMin) / (360 - Me._AngleRotateStart * 2) + Me._ScaleMin, digits)
 
                     ' Value is assigned a second time here, so ValueChanged is raised twice for
-                    ' one move when ScaleReverse is on.
+                    ' one move when ScaleReverse is on. The mirror keeps ScaleMin: with 10..100,
+                    ' 82 becomes 28.
                     If Me.ScaleReverse = True Then
-                        Value = Me._ScaleMax - Value
+                        Value = Me._ScaleMax + Me._ScaleMin - Value
                     End If
                 Else
-                    If Me.angleRotate >= 360 - Me._AngleRotateStart And Value <> _ScaleMax Then
+                    If Me.angleRotate >= 360 - Me._AngleRotateStart And Value <> If(Me.ScaleReverse, _ScaleMin, _ScaleMax) Then
                         Me.angleRotate = 360 - Me._AngleRotateStart
                         Knob.Invalidate()
                         Knob.Update()
@@ -1414,7 +1421,7 @@ Partial Public Class Gauge
                         End If
 
                     End If
-                    If Me.angleRotate <= Me._AngleRotateStart And Value <> _ScaleMin Then
+                    If Me.angleRotate <= Me._AngleRotateStart And Value <> If(Me.ScaleReverse, _ScaleMax, _ScaleMin) Then
                         Me.angleRotate = Me._AngleRotateStart
                         Knob.Invalidate()
                         Knob.Update()
@@ -1436,7 +1443,8 @@ Partial Public Class Gauge
     Private Sub edit_angleRotate()
         ' With the same settings, Value 50 gives 50 * 300 / 100 + 30 = 180. ScaleMax must differ
         ' from ScaleMin. The result is stored in an Integer, so it is rounded to whole degrees.
-        angleRotate = (_Value - _ScaleMin) * (360 - Me._AngleRotateStart * 2) / Math.Abs(_ScaleMax - _ScaleMin) + _AngleRotateStart
+        ' With ScaleReverse, ScaleMax sits at AngleRotateStart, as rotate maps it.
+        angleRotate = If(_ScaleReverse, _ScaleMax - _Value, _Value - _ScaleMin) * (360 - Me._AngleRotateStart * 2) / Math.Abs(_ScaleMax - _ScaleMin) + _AngleRotateStart
     End Sub
     Function angleGR(ByVal xc, ByVal yc, ByVal x0, ByVal y0, ByVal x, ByVal y) As Double
 
@@ -1446,7 +1454,7 @@ Partial Public Class Gauge
         ' Law of cosines: this is the angle at (xc, yc) between the rays to (x0, y0) and to (x,
         ' y), in 0..180 degrees. With centre (45,45), reference (45,90) and pointer (90,45): a =
         ' 45, c = 45 and b ≈ 63.64, so the ratio is 0 and the result is 90. Both a and c must be
-        ' non-zero; a is zero when the pointer sits exactly on the centre.
+        ' non-zero; a is zero when the pointer sits exactly on the centre, which rotate skips.
         Dim angle As Double = Math.Acos((a ^ 2 + c ^ 2 - b ^ 2) / (2 * a * c))
         angle = Math.Round(angle * (180 / Math.PI))
         Return angle

@@ -24,6 +24,9 @@ Public Class GaugeTests
         ' ScaleMax sits at 360 - AngleRotateStart, ScaleMin at AngleRotateStart.
         Assert.Equal(Color.Lime.ToArgb, AtAngle(k, 330, gauge.MarkerPosition).ToArgb)
         Assert.NotEqual(Color.Lime.ToArgb, AtAngle(k, 30, gauge.MarkerPosition).ToArgb)
+        ' Bright is the alpha of each ring, also when set after their colours.
+        gauge.Bright = 100
+        Assert.True(Painted(gauge).GetPixel(gauge.Width \ 2, gauge.BkGdBorderWidth \ 4).A < 200)
     End Sub
 
     <Fact>
@@ -37,7 +40,7 @@ Public Class GaugeTests
 
     <Fact>
     Sub ValueSetInCodeIsClampedShownAndReported()
-        Dim gauge As New Gauge
+        Dim gauge As New Gauge With {.MarkerColor1 = Color.Lime, .MarkerColor2 = Color.Lime}
         Dim raised As Integer = 0
         AddHandler gauge.ValueChanged, Sub() raised += 1
         gauge.Value = 150
@@ -46,6 +49,10 @@ Public Class GaugeTests
         gauge.Value = -5
         Assert.Equal(0, gauge.Value)
         Assert.Equal(2, raised)
+        ' A reversed scale puts ScaleMax at AngleRotateStart, where its number stands.
+        gauge.Value = 100
+        gauge.ScaleReverse = True
+        Assert.Equal(Color.Lime.ToArgb, AtAngle(Painted(Part(gauge, "Knob")), 30, gauge.MarkerPosition).ToArgb)
     End Sub
 
     <Fact>
@@ -65,6 +72,20 @@ Public Class GaugeTests
         Assert.Equal(100, gauge.Value)
         Raise(knob, "OnMouseUp", Mouse(w \ 2 - 5, h - 1))
         Assert.Equal(0, Count(Painted(gauge), AddressOf IsLime))
+        ' A press on the centre pixel has no angle and leaves the value.
+        Raise(knob, "OnMouseDown", Mouse(w \ 2, h \ 2))
+        Assert.Equal(100, gauge.Value)
+        Raise(knob, "OnMouseUp", Mouse(w \ 2, h \ 2))
+
+        ' A reversed scale mirrors within ScaleMin..ScaleMax, and its dead zones give its own ends.
+        gauge.ScaleMin = 10
+        gauge.ScaleReverse = True
+        Raise(knob, "OnMouseDown", Mouse(w - 1, h \ 2))
+        Assert.Equal(28, gauge.Value)
+        Raise(knob, "OnMouseUp", Mouse(w - 1, h \ 2))
+        gauge.Value = 100
+        Raise(knob, "OnMouseDown", Mouse(w \ 2 + 5, h - 1))
+        Assert.Equal(10, gauge.Value)
     End Sub
 
     <Fact>
