@@ -1159,7 +1159,7 @@ Public Class Slider
                 colB2 = Int(_GradientColor2.B) - stepCol2B * StepLight
                 _LightColCurrentr2 = Color.FromArgb(colR2, colG2, colB2)
 
-                Me.Invalidate()
+                Me.Invalidate(True)
                 Me.Update()
             Else
                 flagLight = ""
@@ -1187,7 +1187,7 @@ Public Class Slider
                 colB2 = Int(_LightColor2.B) + stepCol2B * (_CountStepLight - StepLight)
                 _LightColCurrentr2 = Color.FromArgb(colR2, colG2, colB2)
 
-                Me.Invalidate()
+                Me.Invalidate(True)
                 Me.Update()
             Else
                 flagLight = ""

@@ -104,12 +104,16 @@ Public Class SliderTests
 
     <Fact>
     Sub HoverLightsTheTrackAndTheRegulator()
-        Dim slider As New Slider
+        Dim slider As New Slider With {.BackColor = Color.White}
         Dim track = Part(slider, "PictureBox1"), regulator = Part(slider, "Regulator")
         Dim x As Integer = 3, y As Integer = slider.Height \ 4
         Dim before As Color = Painted(track).GetPixel(x, y)
+        ' Each step of the fade repaints the track box, which paints the colours.
+        Dim repaints As Integer = 0
+        AddHandler track.Invalidated, Sub() repaints += 1
+        slider.CreateControl()
         Raise(track, "OnMouseMove", Mouse(x, y))
-        RunTimer(slider, "TimerLight")
+        Assert.Equal(RunTimer(slider, "TimerLight") - 1, repaints)
         Assert.True(Painted(track).GetPixel(x, y).R > before.R + 100)
         Raise(track, "OnMouseLeave", EventArgs.Empty)
         RunTimer(slider, "TimerLight")
