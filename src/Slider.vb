@@ -946,7 +946,7 @@ Public Class Slider
             Case myGradientStyle.Vertical
                 Dim brush1 As New Drawing2D.LinearGradientBrush( _
                     New Point(0, 0), _
-                    New Point(Regulator.Width, Regulator.Height), _
+                    New Point(0, Regulator.Height), _
                     gradientColor1, _
                     gradientColor2)
                 brush1.GammaCorrection = _GammaCorrection
@@ -1031,7 +1031,7 @@ Public Class Slider
             Case myGradientStyle.Vertical
                 Dim brush1 As New Drawing2D.LinearGradientBrush( _
                     New Point(0, 0), _
-                    New Point(Me.Width, Me.Height), _
+                    New Point(0, Me.Height), _
                     _LightColCurrentr1, _
                     _LightColCurrentr2)
                 brush1.GammaCorrection = _GammaCorrection

@@ -469,7 +469,7 @@ System.ComponentModel.Description("Отступ от края по х для ц�
 
             Case myGradientStyle.Vertical
                 Dim My_p1 As New Point(0, 0)
-                Dim My_p2 As New Point(Me.Width, Me.Height)
+                Dim My_p2 As New Point(0, Me.Height)
                 Dim P As New Drawing2D.LinearGradientBrush(My_p1, My_p2, enterCol, exitCol)
                 P.GammaCorrection = _GammaCorrection
                 g.FillPath(P, GP)
@@ -503,7 +503,7 @@ System.ComponentModel.Description("Отступ от края по х для ц�
                     ' b is created only for the circle style. Only the circle branches below
                     ' use it.
                     b = New Drawing2D.PathGradientBrush(check_GP)
-                    b.CenterPoint = New PointF(cord1_x + (Me.Width - cord1_x) / 4, cord1_y + (Me.Width - cord1_y) / 4)
+                    b.CenterPoint = New PointF(cord1_x + (Me.Width - cord1_x) / 4, cord1_y + (Me.Height - cord1_y) / 4)
             End Select
 
             ' The marker style is checked twice: once to build the path, once to choose the
