@@ -995,10 +995,10 @@ Partial Public Class Gauge
         ' Any exception ends the scale drawing silently; the background already painted stays.
         Try
             Quality_paint(g)
-            Dim fontDemo As New Font("Times New Roman", CSng(_ScaleSizeFont * kZoom), FontStyle.Bold)
+            Dim fontScale As New Font("Times New Roman", CSng(_ScaleSizeFont * kZoom), FontStyle.Bold)
             ' AddString takes the em size in pixels, so points are converted: at 96 dpi a 12 pt
             ' font gives 16.
-            Dim dDemo As Single = Me.CreateGraphics.DpiY * fontDemo.SizeInPoints / 72
+            Dim emSize As Single = Me.CreateGraphics.DpiY * fontScale.SizeInPoints / 72
             Dim path As New GraphicsPath
             Select Case _ScaleStyle
                 Case myScaleStyle.None
@@ -1012,32 +1012,30 @@ Partial Public Class Gauge
                     Dim r1 As Integer = _ScaleRadius, r2 As Integer = _ScaleRadius2
                     Dim angle0 As Double = (90 + _AngleRotateStart) * Math.PI / 180
                     ' Number of intervals. A range of 100 with interval 10 gives 10 intervals and
-                    ' 11 ticks; with start 30, h0 = 300 / 10 = 30 degrees each.
+                    ' 11 ticks; with start 30, angleStep = 300 / 10 = 30 degrees each.
                     Dim NumberMark = Math.Round(Math.Abs(_ScaleMax - _ScaleMin) / _ScaleInterval)
-                    Dim end0 = Math.Abs(_ScaleMax - _ScaleMin) Mod _ScaleInterval
-                    Dim w0 As Integer = 0
-                    Dim h0 = (360 - _AngleRotateStart * 2) / NumberMark * Math.PI / 180
+                    Dim angleStep = (360 - _AngleRotateStart * 2) / NumberMark * Math.PI / 180
                     Dim xA = Me.Width / 2, yA = Me.Height / 2
                     ' For each tick, the even slot holds the inner end at ScaleRadius and the odd
                     ' slot the outer end at ScaleRadius2.
-                    Dim p00(NumberMark * 2 + 1 + w0) As Point
+                    Dim tickEnds(NumberMark * 2 + 1) As Point
                     For i As Integer = 0 To NumberMark
                         ' x is negated relative to the GDI arc, so tick 0 sits at the lower right
                         ' end and the ticks advance counter-clockwise. The arc is symmetric about
                         ' the bottom, so both cover the same span.
-                        p00(i * 2).X = xA - r1 * Math.Cos(angle0 + i * h0)
-                        p00(i * 2).Y = yA + r1 * Math.Sin(angle0 + i * h0)
+                        tickEnds(i * 2).X = xA - r1 * Math.Cos(angle0 + i * angleStep)
+                        tickEnds(i * 2).Y = yA + r1 * Math.Sin(angle0 + i * angleStep)
 
-                        p00(i * 2 + 1).X = xA - r2 * Math.Cos(angle0 + i * h0)
-                        p00(i * 2 + 1).Y = yA + r2 * Math.Sin(angle0 + i * h0)
-                        g.DrawLine(New Pen(_ScaleColor, _ScaleLineWidth), p00(i * 2).X, p00(i * 2).Y, p00(i * 2 + 1).X, p00(i * 2 + 1).Y)
+                        tickEnds(i * 2 + 1).X = xA - r2 * Math.Cos(angle0 + i * angleStep)
+                        tickEnds(i * 2 + 1).Y = yA + r2 * Math.Sin(angle0 + i * angleStep)
+                        g.DrawLine(New Pen(_ScaleColor, _ScaleLineWidth), tickEnds(i * 2).X, tickEnds(i * 2).Y, tickEnds(i * 2 + 1).X, tickEnds(i * 2 + 1).Y)
                     Next
 
                     g.DrawPath(New Pen(_ScaleColor, _ScaleArcWidth), path)
 
                     If ScaleNumberVisible Then
-                        Dim N1 As Integer = 0
-                        Dim stepN As Double, minN As Object, maxN As Object
+                        Dim labelIndex As Integer = 0
+                        Dim stepN As Double, minN As Double, maxN As Double
                         ' When not reversed, labels count down from ScaleMax, so the first label
                         ' lands at the lower right end, where rotate maps the knob to ScaleMax.
                         If _ScaleReverse Then
@@ -1054,34 +1052,31 @@ Partial Public Class Gauge
                             ' accumulation error such as 0.30000000000000004. Changing i here also
                             ' changes where the next iteration starts.
                             i = Math.Round(i, 2)
-                            Dim iDouble As Double = i
-                            Dim path2 As New GraphicsPath
-                            path2.AddString(iDouble.ToString, fontDemo.FontFamily, fontDemo.Style, dDemo, New PointF(0, 0), StringFormat.GenericDefault)
-                            Dim rectText As RectangleF = path2.GetBounds
+                            Dim pathMeasure As New GraphicsPath
+                            pathMeasure.AddString(i.ToString, fontScale.FontFamily, fontScale.Style, emSize, New PointF(0, 0), StringFormat.GenericDefault)
+                            Dim rectText As RectangleF = pathMeasure.GetBounds
 
-                            Dim path3 As New GraphicsPath
+                            Dim pathLabel As New GraphicsPath
                             ' Each label is first laid out horizontally, centred below the control
                             ' centre at ScaleRadiusText, and then rotated into place.
-                            path3.AddString(iDouble.ToString, fontDemo.FontFamily, fontDemo.Style, dDemo, New PointF(Me.Width / 2 - rectText.Width / 2 - rectText.X, Me.Height / 2 + _ScaleRadiusText), StringFormat.GenericDefault)
+                            pathLabel.AddString(i.ToString, fontScale.FontFamily, fontScale.Style, emSize, New PointF(Me.Width / 2 - rectText.Width / 2 - rectText.X, Me.Height / 2 + _ScaleRadiusText), StringFormat.GenericDefault)
                             ' Labels in the upper half (between 180 and 360 degrees) are turned
                             ' 180 degrees about their own centre so they read upright after the
                             ' rotation below.
-                            If ((angle0 + N1 * h0) * 180 / Math.PI > 180) And ((angle0 + N1 * h0) * 180 / Math.PI < 360) Then
+                            If ((angle0 + labelIndex * angleStep) * 180 / Math.PI > 180) And ((angle0 + labelIndex * angleStep) * 180 / Math.PI < 360) Then
                                 Dim myMatrix As New Drawing2D.Matrix
-                                Dim Angle As Object = 180
-                                Dim z As Object = New PointF(Me.Width / 2, Me.Height / 2 + _ScaleRadiusText + rectText.Y + rectText.Height / 2)
-                                myMatrix.RotateAt(Angle, z)
-                                path3.Transform(myMatrix)
+                                myMatrix.RotateAt(180, New PointF(Me.Width / 2, Me.Height / 2 + _ScaleRadiusText + rectText.Y + rectText.Height / 2))
+                                pathLabel.Transform(myMatrix)
                             End If
 
                             Dim myMatrix2 As New Drawing2D.Matrix
                             ' Rotation in degrees about the control centre. At 120 degrees this is
                             ' 330, which moves the text from the bottom to the lower right end,
                             ' matching tick 0.
-                            Dim angleText = 360 - (angle0 + N1 * h0) * 180 / Math.PI + 90
-                            Dim z0 = New PointF(Me.Width / 2, Me.Height / 2)
-                            myMatrix2.RotateAt(angleText, z0)
-                            path3.Transform(myMatrix2)
+                            Dim angleText = 360 - (angle0 + labelIndex * angleStep) * 180 / Math.PI + 90
+                            Dim center = New PointF(Me.Width / 2, Me.Height / 2)
+                            myMatrix2.RotateAt(angleText, center)
+                            pathLabel.Transform(myMatrix2)
 
                             Dim brush As Brush
                             ' A label is lit when it lies within half a step of Value. At an exact
@@ -1094,8 +1089,8 @@ Partial Public Class Gauge
                                 brush = New SolidBrush(_ScaleNumberColor)
                             End If
 
-                            g.FillPath(brush, path3)
-                            N1 += 1
+                            g.FillPath(brush, pathLabel)
+                            labelIndex += 1
                         Next
                     End If
 
@@ -1104,25 +1099,23 @@ Partial Public Class Gauge
                     Dim r1 As Integer = _ScaleRadius, r2 As Integer = _ScaleRadius2
                     Dim angle0 As Double = (90 + _AngleRotateStart) * Math.PI / 180
                     Dim NumberMark = Math.Round(Math.Abs(_ScaleMax - _ScaleMin) / _ScaleInterval)
-                    Dim end0 = Math.Abs(_ScaleMax - _ScaleMin) Mod _ScaleInterval
-                    Dim w0 As Integer = 0
-                    Dim h0 = (360 - _AngleRotateStart * 2) / NumberMark * Math.PI / 180
+                    Dim angleStep = (360 - _AngleRotateStart * 2) / NumberMark * Math.PI / 180
                     Dim xA = Me.Width / 2, yA = Me.Height / 2
-                    Dim p00(NumberMark * 2 + 1 + w0) As Point
+                    Dim tickEnds(NumberMark * 2 + 1) As Point
                     For i As Integer = 0 To NumberMark
-                        p00(i * 2).X = xA - r1 * Math.Cos(angle0 + i * h0)
-                        p00(i * 2).Y = yA + r1 * Math.Sin(angle0 + i * h0)
+                        tickEnds(i * 2).X = xA - r1 * Math.Cos(angle0 + i * angleStep)
+                        tickEnds(i * 2).Y = yA + r1 * Math.Sin(angle0 + i * angleStep)
 
-                        p00(i * 2 + 1).X = xA - r2 * Math.Cos(angle0 + i * h0)
-                        p00(i * 2 + 1).Y = yA + r2 * Math.Sin(angle0 + i * h0)
-                        g.DrawLine(New Pen(_ScaleColor, _ScaleLineWidth), p00(i * 2).X, p00(i * 2).Y, p00(i * 2 + 1).X, p00(i * 2 + 1).Y)
+                        tickEnds(i * 2 + 1).X = xA - r2 * Math.Cos(angle0 + i * angleStep)
+                        tickEnds(i * 2 + 1).Y = yA + r2 * Math.Sin(angle0 + i * angleStep)
+                        g.DrawLine(New Pen(_ScaleColor, _ScaleLineWidth), tickEnds(i * 2).X, tickEnds(i * 2).Y, tickEnds(i * 2 + 1).X, tickEnds(i * 2 + 1).Y)
                     Next
 
                     g.DrawPath(New Pen(_ScaleColor, _ScaleArcWidth), path)
 
                     If ScaleNumberVisible Then
-                        Dim N1 As Integer = 0
-                        Dim stepN As Double, minN As Object, maxN As Object
+                        Dim labelIndex As Integer = 0
+                        Dim stepN As Double, minN As Double, maxN As Double
                         If _ScaleReverse Then
                             stepN = _ScaleInterval
                             minN = _ScaleMin
@@ -1135,43 +1128,42 @@ Partial Public Class Gauge
 
                         For i As Double = minN To maxN Step stepN
                             i = Math.Round(i, 2)
-                            Dim iDouble As Double = i
 
-                            Dim centerX = xA - _ScaleRadiusText * Math.Cos(angle0 + N1 * h0)
-                            Dim centerY = yA + _ScaleRadiusText * Math.Sin(angle0 + N1 * h0)
+                            Dim centerX = xA - _ScaleRadiusText * Math.Cos(angle0 + labelIndex * angleStep)
+                            Dim centerY = yA + _ScaleRadiusText * Math.Sin(angle0 + labelIndex * angleStep)
 
-                            Dim path2 As New GraphicsPath
-                            path2.AddString(iDouble.ToString, fontDemo.FontFamily, fontDemo.Style, dDemo, New PointF(0, 0), StringFormat.GenericDefault)
-                            Dim rectText As RectangleF = path2.GetBounds
+                            Dim pathMeasure As New GraphicsPath
+                            pathMeasure.AddString(i.ToString, fontScale.FontFamily, fontScale.Style, emSize, New PointF(0, 0), StringFormat.GenericDefault)
+                            Dim rectText As RectangleF = pathMeasure.GetBounds
 
-                            Dim path3 As New GraphicsPath
+                            Dim pathLabel As New GraphicsPath
 
                             ' In Style2 the labels stay horizontal. The branch is chosen by the
                             ' label angle in degrees, which runs from 90 + AngleRotateStart up to
                             ' 450 - AngleRotateStart, so values above 360 occur.
-                            If (angle0 + N1 * h0) * 180 / Math.PI = 360 Then
-                                path3.AddString(iDouble.ToString, fontDemo.FontFamily, fontDemo.Style, dDemo, New PointF(centerX - rectText.Width - rectText.X - rectText.Width / 2 - rectText.X / 2, centerY - rectText.Height - rectText.Y / 2), StringFormat.GenericDefault)
+                            If (angle0 + labelIndex * angleStep) * 180 / Math.PI = 360 Then
+                                pathLabel.AddString(i.ToString, fontScale.FontFamily, fontScale.Style, emSize, New PointF(centerX - rectText.Width - rectText.X - rectText.Width / 2 - rectText.X / 2, centerY - rectText.Height - rectText.Y / 2), StringFormat.GenericDefault)
                             End If
-                            If (angle0 + N1 * h0) * 180 / Math.PI = 180 Then
-                                path3.AddString(iDouble.ToString, fontDemo.FontFamily, fontDemo.Style, dDemo, New PointF(centerX, centerY - rectText.Height - rectText.Y / 2), StringFormat.GenericDefault)
+                            If (angle0 + labelIndex * angleStep) * 180 / Math.PI = 180 Then
+                                pathLabel.AddString(i.ToString, fontScale.FontFamily, fontScale.Style, emSize, New PointF(centerX, centerY - rectText.Height - rectText.Y / 2), StringFormat.GenericDefault)
                             End If
-                            If (angle0 + N1 * h0) * 180 / Math.PI = 270 Then
-                                path3.AddString(iDouble.ToString, fontDemo.FontFamily, fontDemo.Style, dDemo, New PointF(centerX - rectText.Width - rectText.X / 2, centerY - rectText.Height - rectText.Y - rectText.Height / 2 - rectText.Y), StringFormat.GenericDefault)
+                            If (angle0 + labelIndex * angleStep) * 180 / Math.PI = 270 Then
+                                pathLabel.AddString(i.ToString, fontScale.FontFamily, fontScale.Style, emSize, New PointF(centerX - rectText.Width - rectText.X / 2, centerY - rectText.Height - rectText.Y - rectText.Height / 2 - rectText.Y), StringFormat.GenericDefault)
                             End If
-                            If (angle0 + N1 * h0) * 180 / Math.PI = 90 Then
-                                path3.AddString(iDouble.ToString, fontDemo.FontFamily, fontDemo.Style, dDemo, New PointF(centerX - rectText.Width + rectText.X / 2, centerY), StringFormat.GenericDefault)
+                            If (angle0 + labelIndex * angleStep) * 180 / Math.PI = 90 Then
+                                pathLabel.AddString(i.ToString, fontScale.FontFamily, fontScale.Style, emSize, New PointF(centerX - rectText.Width + rectText.X / 2, centerY), StringFormat.GenericDefault)
                             End If
-                            If (angle0 + N1 * h0) * 180 / Math.PI > 360 Then
-                                path3.AddString(iDouble.ToString, fontDemo.FontFamily, fontDemo.Style, dDemo, New PointF(centerX - rectText.Width - rectText.X - rectText.Width / 2 - rectText.X / 2, centerY - rectText.Height - rectText.Y / 2), StringFormat.GenericDefault)
+                            If (angle0 + labelIndex * angleStep) * 180 / Math.PI > 360 Then
+                                pathLabel.AddString(i.ToString, fontScale.FontFamily, fontScale.Style, emSize, New PointF(centerX - rectText.Width - rectText.X - rectText.Width / 2 - rectText.X / 2, centerY - rectText.Height - rectText.Y / 2), StringFormat.GenericDefault)
                             End If
-                            If (angle0 + N1 * h0) * 180 / Math.PI > 90 And (angle0 + N1 * h0) * 180 / Math.PI < 180 Then
-                                path3.AddString(iDouble.ToString, fontDemo.FontFamily, fontDemo.Style, dDemo, New PointF(centerX - rectText.Width + rectText.X + rectText.Width / 2 + rectText.X / 2, centerY - rectText.Height - rectText.Y / 2), StringFormat.GenericDefault)
+                            If (angle0 + labelIndex * angleStep) * 180 / Math.PI > 90 And (angle0 + labelIndex * angleStep) * 180 / Math.PI < 180 Then
+                                pathLabel.AddString(i.ToString, fontScale.FontFamily, fontScale.Style, emSize, New PointF(centerX - rectText.Width + rectText.X + rectText.Width / 2 + rectText.X / 2, centerY - rectText.Height - rectText.Y / 2), StringFormat.GenericDefault)
                             End If
-                            If (angle0 + N1 * h0) * 180 / Math.PI > 180 And (angle0 + N1 * h0) * 180 / Math.PI < 270 Then
-                                path3.AddString(iDouble.ToString, fontDemo.FontFamily, fontDemo.Style, dDemo, New PointF(centerX - rectText.Width + rectText.X + rectText.Width / 2 + rectText.X / 2, centerY - rectText.Height - rectText.Y / 2), StringFormat.GenericDefault)
+                            If (angle0 + labelIndex * angleStep) * 180 / Math.PI > 180 And (angle0 + labelIndex * angleStep) * 180 / Math.PI < 270 Then
+                                pathLabel.AddString(i.ToString, fontScale.FontFamily, fontScale.Style, emSize, New PointF(centerX - rectText.Width + rectText.X + rectText.Width / 2 + rectText.X / 2, centerY - rectText.Height - rectText.Y / 2), StringFormat.GenericDefault)
                             End If
-                            If (angle0 + N1 * h0) * 180 / Math.PI > 270 And (angle0 + N1 * h0) * 180 / Math.PI < 360 Then
-                                path3.AddString(iDouble.ToString, fontDemo.FontFamily, fontDemo.Style, dDemo, New PointF(centerX - rectText.Width - rectText.X - rectText.Width / 2 - rectText.X / 2, centerY - rectText.Height - rectText.Y / 2), StringFormat.GenericDefault)
+                            If (angle0 + labelIndex * angleStep) * 180 / Math.PI > 270 And (angle0 + labelIndex * angleStep) * 180 / Math.PI < 360 Then
+                                pathLabel.AddString(i.ToString, fontScale.FontFamily, fontScale.Style, emSize, New PointF(centerX - rectText.Width - rectText.X - rectText.Width / 2 - rectText.X / 2, centerY - rectText.Height - rectText.Y / 2), StringFormat.GenericDefault)
                             End If
 
                             Dim brush As Brush
@@ -1180,8 +1172,8 @@ Partial Public Class Gauge
                             Else
                                 brush = New SolidBrush(_ScaleNumberColor)
                             End If
-                            g.FillPath(brush, path3)
-                            N1 += 1
+                            g.FillPath(brush, pathLabel)
+                            labelIndex += 1
                         Next
                     End If
             End Select
