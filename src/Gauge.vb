@@ -16,7 +16,7 @@ Partial Public Class Gauge
     Dim _constMarkerWidth, _constMarkerHeight, _constMarkerPosition As Integer
     Dim _constLabel, _constLocationLabel As Point
     Dim _constSizeLabel As Size
-    Dim _constLabelSizeFont
+    Dim _constLabelSizeFont As Single
     Dim MyPassword As String
     Dim StepLight As Integer
     Dim flagLight As String
@@ -1184,8 +1184,7 @@ Partial Public Class Gauge
 
 
     Private Sub Knob_Paint(ByVal sender As Object, ByVal e As System.Windows.Forms.PaintEventArgs) Handles Knob.Paint
-        Dim g As Graphics = e.Graphics
-        create_Knob(g)
+        create_Knob(e.Graphics)
         If MyPassword <> _Password Then
             Dim fontDemo As New Font("Times New Roman", CSng(_PasswordSizeFont * kZoom), FontStyle.Bold)
             Dim dDemo As Single = Me.CreateGraphics.DpiY * fontDemo.SizeInPoints / 72
@@ -1453,8 +1452,7 @@ Partial Public Class Gauge
     End Function 'функция вычисления угла
 
     Function distance(ByVal x1, ByVal y1, ByVal x2, ByVal y2) As Double
-        Dim a As Double = Math.Sqrt((x2 - x1) ^ 2 + (y2 - y1) ^ 2)
-        Return a
+        Return Math.Sqrt((x2 - x1) ^ 2 + (y2 - y1) ^ 2)
     End Function 'функция нахождения расстояния между точками
 #End Region
 
@@ -1520,13 +1518,13 @@ Partial Public Class Gauge
         ' background R 200, light R 100 and CountStepLight 10 the step is 10, so R moves 200, 190
         ' … 100 over ten ticks. CountStepLight must be non-zero. Every colour setter and
         ' CountStepLight call this again, so the steps always match the current colours.
-        stepCol1R = CShort(Int(_BkGdGrCol1.R) - Int(_LightColor1.R)) / _CountStepLight
-        stepCol1G = CShort(Int(_BkGdGrCol1.G) - Int(_LightColor1.G)) / _CountStepLight
-        stepCol1B = CShort(Int(_BkGdGrCol1.B) - Int(_LightColor1.B)) / _CountStepLight
+        stepCol1R = (Int(_BkGdGrCol1.R) - Int(_LightColor1.R)) / _CountStepLight
+        stepCol1G = (Int(_BkGdGrCol1.G) - Int(_LightColor1.G)) / _CountStepLight
+        stepCol1B = (Int(_BkGdGrCol1.B) - Int(_LightColor1.B)) / _CountStepLight
 
-        stepCol2R = CShort(Int(_BkGdGrCol2.R) - Int(_LightColor2.R)) / _CountStepLight
-        stepCol2G = CShort(Int(_BkGdGrCol2.G) - Int(_LightColor2.G)) / _CountStepLight
-        stepCol2B = CShort(Int(_BkGdGrCol2.B) - Int(_LightColor2.B)) / _CountStepLight
+        stepCol2R = (Int(_BkGdGrCol2.R) - Int(_LightColor2.R)) / _CountStepLight
+        stepCol2G = (Int(_BkGdGrCol2.G) - Int(_LightColor2.G)) / _CountStepLight
+        stepCol2B = (Int(_BkGdGrCol2.B) - Int(_LightColor2.B)) / _CountStepLight
     End Sub
 
 #End Region
