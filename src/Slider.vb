@@ -809,7 +809,7 @@ Public Class Slider
             ' grab point keeps the same spot of the knob under the cursor. The result is then
             ' clamped to LineOtstup .. Height - LineOtstup - RegHeight, the same range edit_Reg
             ' uses.
-            Dim y As Object = Regulator.Location.Y - (RegulatorMouseDownY - e.Y)
+            Dim y As Integer = Regulator.Location.Y - (RegulatorMouseDownY - e.Y)
             If y < _LineOtstup Then
                 y = _LineOtstup
             End If
@@ -830,7 +830,7 @@ Public Class Slider
         ' margins minus the knob height. Example: Height 150, LineOtstup 10, RegHeight 20 gives a
         ' travel of 110. Value 5 in 0..10 gives 5*110/10 + 10 = 65. Larger values sit lower, so
         ' MinValue is at the top.
-        Dim y As Object = _
+        Dim y As Integer = _
             Math.Round((_Value - _MinValue) * (Me.Height - 2 * _LineOtstup - _RegHeight) / (_MaxValue - _MinValue) _
             + _LineOtstup)
         If y < _LineOtstup Then
@@ -895,7 +895,6 @@ Public Class Slider
         Call Quality_paint(g)
 
         ' настраиваем обьект регулятора
-        Dim borderPath As Drawing2D.GraphicsPath = New Drawing2D.GraphicsPath
         Dim mainPath As Drawing2D.GraphicsPath = New Drawing2D.GraphicsPath
         ' Two half-circles of diameter Width, the top one from 180 to 360 degrees and the bottom
         ' one from 0 to 180, closed into a capsule.
@@ -903,14 +902,14 @@ Public Class Slider
         mainPath.AddArc(0, 0 + Regulator.Height - Regulator.Width, Regulator.Width, Regulator.Width, 360, 180)
         mainPath.CloseFigure()
 
-        Dim mainPath1 As Drawing2D.GraphicsPath = New Drawing2D.GraphicsPath
+        Dim clipPath As Drawing2D.GraphicsPath = New Drawing2D.GraphicsPath
 
         ' One pixel smaller than the fill path. Used as the Region, so the knob's corners outside
         ' the capsule are clipped away and show what lies underneath.
-        mainPath1.AddArc(0, 0, Regulator.Width - 1, Regulator.Width - 1, 180, 180)
-        mainPath1.AddArc(0, 0 + Regulator.Height - Regulator.Width, Regulator.Width - 1, Regulator.Width - 1, 360, 180)
-        mainPath1.CloseFigure()
-        Regulator.Region = New Region(mainPath1)
+        clipPath.AddArc(0, 0, Regulator.Width - 1, Regulator.Width - 1, 180, 180)
+        clipPath.AddArc(0, 0 + Regulator.Height - Regulator.Width, Regulator.Width - 1, Regulator.Width - 1, 360, 180)
+        clipPath.CloseFigure()
+        Regulator.Region = New Region(clipPath)
 
         Dim gradientColor1 As System.Drawing.Color
         Dim gradientColor2 As System.Drawing.Color
@@ -954,16 +953,16 @@ Public Class Slider
 
         End Select
         If _RegWidthBorder > 0 Then
-            Dim borderPath1 As Drawing2D.GraphicsPath = New Drawing2D.GraphicsPath
+            Dim borderPath As Drawing2D.GraphicsPath = New Drawing2D.GraphicsPath
             ' Inset by half the pen width, as on the track, so the knob outline stays inside the
             ' clipping region.
-            borderPath1.AddArc(0 + _RegWidthBorder \ 2, 0 + _RegWidthBorder \ 2, Regulator.Width - _RegWidthBorder, Regulator.Width - _RegWidthBorder, 180, 180)
-            borderPath1.AddArc(0 + _RegWidthBorder \ 2, 0 + Regulator.Height - Regulator.Width + _RegWidthBorder \ 2, Regulator.Width - _RegWidthBorder, Regulator.Width - _RegWidthBorder, 360, 180)
-            borderPath1.CloseFigure()
+            borderPath.AddArc(0 + _RegWidthBorder \ 2, 0 + _RegWidthBorder \ 2, Regulator.Width - _RegWidthBorder, Regulator.Width - _RegWidthBorder, 180, 180)
+            borderPath.AddArc(0 + _RegWidthBorder \ 2, 0 + Regulator.Height - Regulator.Width + _RegWidthBorder \ 2, Regulator.Width - _RegWidthBorder, Regulator.Width - _RegWidthBorder, 360, 180)
+            borderPath.CloseFigure()
             If RegulatorMouse = False Or _RegBacklightBorder = False Then
-                g.DrawPath(New Pen(_RegBorderColor, _RegWidthBorder), borderPath1)
+                g.DrawPath(New Pen(_RegBorderColor, _RegWidthBorder), borderPath)
             Else
-                g.DrawPath(New Pen(_RegBacklightBorderColor, _RegWidthBorder), borderPath1)
+                g.DrawPath(New Pen(_RegBacklightBorderColor, _RegWidthBorder), borderPath)
             End If
         End If
 
@@ -1130,13 +1129,13 @@ Public Class Slider
 
     Private Sub TimerLight_Tick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles TimerLight.Tick
         ' вкл подсвет
-        Dim colR1 As Object
-        Dim colG1 As Object
-        Dim colB1 As Object
+        Dim colR1 As Double
+        Dim colG1 As Double
+        Dim colB1 As Double
 
-        Dim colR2 As Object
-        Dim colG2 As Object
-        Dim colB2 As Object
+        Dim colR2 As Double
+        Dim colG2 As Double
+        Dim colB2 As Double
         If flagLight = "Move" Then
             If StepLight < _CountStepLight Then
                 StepLight += 1
