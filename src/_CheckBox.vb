@@ -14,7 +14,7 @@ Public Class _CheckBox
     ''' </summary>
     Dim _constWidth As Integer = 100
     Dim _constHeight As Integer = 100
-    Dim _constMarkerPenWidth = 5
+    Dim _constMarkerPenWidth As Integer = 5
 
     Event CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs)
 
@@ -359,7 +359,7 @@ System.ComponentModel.Description("Отступ от края по х для ц�
     Dim _MarkerGrColor1 As Color = Color.Silver
     Dim _MarkerGrColor2 As Color = Color.White
 
-    Dim _MarkerPenWidth As Integer = 5
+    Dim _MarkerPenWidth As Integer = _constMarkerPenWidth
     <System.ComponentModel.Category("CheckBox"), _
     System.ComponentModel.Description("Стиль градиента")> _
           Public Property MarkerPenWidth() As Integer
@@ -396,9 +396,7 @@ System.ComponentModel.Description("Отступ от края по х для ц�
     End Sub
 
     Private Sub _CheckBox_Paint(ByVal sender As System.Object, ByVal e As System.Windows.Forms.PaintEventArgs) Handles Me.Paint
-        Dim g As Graphics
-        g = e.Graphics
-        create_control(g)
+        create_control(e.Graphics)
     End Sub
     Public Enum myLightStyle
         CheckBox
